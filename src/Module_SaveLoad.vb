@@ -21,13 +21,13 @@ Module Module_SaveLoad
     End Sub
 
     ''' <summary>
-    ''' SB starts as Rectangle.Empty and is only ever widened; each call unions every screen's
-    ''' working area into it.
+    ''' SB is the union of every screen's working area, made anew on each call.
     ''' </summary>
     Dim SB As Rectangle
 
     ' Calcola Screen Bounds
     Private Sub GetMaxScreenBounds()
+        SB = Screen.AllScreens(0).WorkingArea
         For Each M As Screen In Screen.AllScreens
             SB = Rectangle.Union(SB, M.WorkingArea)
         Next
@@ -151,7 +151,7 @@ Module Module_SaveLoad
         Dim FileName As String = Application.StartupPath & "\" & AssemblyName() & "_INI.txt"
         If My.Computer.FileSystem.FileExists(FileName) Then
             Dim Rd As StreamReader = File.OpenText(FileName)
-            While Rd.EndOfStream = False
+            While Rd IsNot Nothing AndAlso Rd.EndOfStream = False
                 Dim l As String = Rd.ReadLine
                 ' ExtractParamName takes l ByRef. After this call l holds only the trimmed value.
                 Select Case ExtractParamName(l)

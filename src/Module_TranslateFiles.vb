@@ -41,7 +41,11 @@ Module Module_TranslateFiles
             result = TranslateFile(Path.GetFileName(File.Trim()), PatternIndex)
             Dim ys As String = result.Trim().Replace(" ", "_")
             If Path.GetFileName(File.Trim()) <> ys Then
-                My.Computer.FileSystem.RenameFile(File, ys)
+                Try
+                    My.Computer.FileSystem.RenameFile(File, ys)
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message, "Message from JalsaRix", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
             End If
         Else
             result = TranslateFile(File, PatternIndex)
@@ -225,7 +229,7 @@ Module Module_TranslateFiles
         For Each l As String In lines
             If l.StartsWith("/*") And l.EndsWith("*/") Then
                 l = "//" + l.Substring(2)
-                l = l.Substring(0, l.Length - 3)
+                l = l.Substring(0, l.Length - 2).TrimEnd()
             End If
             input += l + vbCrLf
         Next

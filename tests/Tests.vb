@@ -44,6 +44,12 @@ Public Class Tests
         Assert.Equal({500, 400}, {Form1.Width, Form1.Height})
         Assert.Equal(Screen.PrimaryScreen.WorkingArea.Right - 200, Form1.Left)
         Form1.Close()
+        ' An INI file that can't be opened is passed over and the start goes on.
+        Using New FileStream(Application.StartupPath & "\JalsaRix_INI.txt", FileMode.Open, FileAccess.Read, FileShare.None)
+            Dim start As New Threading.Thread(AddressOf Load_INI) With {.IsBackground = True}
+            start.Start()
+            Assert.True(start.Join(10000))
+        End Using
     End Sub
 
     <Fact>
