@@ -28,14 +28,14 @@ Module Module_TranslateFiles
 
         Dim result As String
         ' Pattern 6 translates the file name instead of the content.
-        Const NumAutoRadioButton As Integer = 6
+        Const FileNamesPatternIndex As Integer = 6
 
         If Not System.IO.File.Exists(File) Then
             MessageBox.Show("File not found", "Message from JalsaRix", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
-        If PatternIndex = NumAutoRadioButton Then
+        If PatternIndex = FileNamesPatternIndex Then
             ' The translated name includes the extension. Spaces become underscores, and the file
             ' is renamed in the same folder only if the name changed.
             result = TranslateFile(Path.GetFileName(File.Trim()), PatternIndex)
@@ -61,11 +61,11 @@ Module Module_TranslateFiles
         fileName = fileName.Trim()
         Dim s As String = ""
 
-        Const NumAutoRadioButton As Integer = 6
+        Const FileNamesPatternIndex As Integer = 6
 
 
         ' Pattern 6 reads no content, so s stays empty.
-        If PatternIndex <> NumAutoRadioButton Then
+        If PatternIndex <> FileNamesPatternIndex Then
 
             If PatternIndex = 0 Then
                 s = ReadTextFile_GB2312(fileName)
@@ -97,7 +97,7 @@ Module Module_TranslateFiles
                 ReplString = """[^""]*"""
             Case 5
                 ReplString = "'[^']*'"
-            Case NumAutoRadioButton
+            Case FileNamesPatternIndex
                 ' traduce il nome del file, il ritorno è necessario altrimenti rinnamva il file tradotto, es file_TR.tr.tr
                 Return Translate(fileName)
             Case 7
