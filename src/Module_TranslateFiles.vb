@@ -39,10 +39,10 @@ Module Module_TranslateFiles
             ' The translated name includes the extension. Spaces become underscores, and the file
             ' is renamed in the same folder only if the name changed.
             result = TranslateFile(Path.GetFileName(File.Trim()), PatternIndex)
-            Dim ys As String = result.Trim().Replace(" ", "_")
-            If Path.GetFileName(File.Trim()) <> ys Then
+            Dim newFileName As String = result.Trim().Replace(" ", "_")
+            If Path.GetFileName(File.Trim()) <> newFileName Then
                 Try
-                    My.Computer.FileSystem.RenameFile(File, ys)
+                    My.Computer.FileSystem.RenameFile(File, newFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Message from JalsaRix", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
@@ -202,19 +202,19 @@ Module Module_TranslateFiles
         Dim mc As MatchCollection = Regex.Matches(input, sPattern)
         For Each m As Match In mc
             Dim lines() As String = Regex.Split(m.Value, "\r?\n")
-            Dim cml As New List(Of String)
+            Dim commentLines As New List(Of String)
             For Each ln As String In lines
-                Dim cml2 As String
-                cml2 = "//" + ln
-                If cml2.StartsWith("////") Then cml2 = cml2.Replace("////", "//")
-                If cml2.StartsWith("///*") Then cml2 = cml2.Replace("///*", "//*")
-                If cml2.StartsWith("//*") Then cml2 = cml2.Replace("//*", "//")
-                If cml2.EndsWith("*/") Then cml2 = cml2.Replace("*/", "")
-                cml.Add(cml2)
+                Dim commentLine As String
+                commentLine = "//" + ln
+                If commentLine.StartsWith("////") Then commentLine = commentLine.Replace("////", "//")
+                If commentLine.StartsWith("///*") Then commentLine = commentLine.Replace("///*", "//*")
+                If commentLine.StartsWith("//*") Then commentLine = commentLine.Replace("//*", "//")
+                If commentLine.EndsWith("*/") Then commentLine = commentLine.Replace("*/", "")
+                commentLines.Add(commentLine)
             Next
             ' Every identical copy of the comment is replaced in one pass, and lines are joined
             ' with Environment.NewLine.
-            input = input.Replace(m.Value, String.Join(Environment.NewLine, cml.ToArray()))
+            input = input.Replace(m.Value, String.Join(Environment.NewLine, commentLines.ToArray()))
         Next
         Return input
 
