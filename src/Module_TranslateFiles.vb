@@ -101,18 +101,12 @@ Module Module_TranslateFiles
                 ' traduce il nome del file, il ritorno è necessario altrimenti rinnamva il file tradotto, es file_TR.tr.tr
                 Return Translate(fileName)
             Case 7
-                Dim r7 As String = s
                 ' Patterns 7 to 9 replace each tab with 2, 3 or 4 spaces and do no translation.
-                r7 = r7.Replace(vbTab, "  ")
-                Return r7
+                Return s.Replace(vbTab, "  ")
             Case 8
-                Dim r8 As String = s
-                r8 = r8.Replace(vbTab, "   ")
-                Return r8
+                Return s.Replace(vbTab, "   ")
             Case 9
-                Dim r9 As String = s
-                r9 = r9.Replace(vbTab, "    ")
-                Return r9
+                Return s.Replace(vbTab, "    ")
         End Select
 
 
